@@ -21,6 +21,10 @@ namespace WPRDSLib
         ComSourceInterfaces("WPRDSLib._DWpRdsEvents\0\0")]
     public class WpRdsClass : _DWpRds, WpRds, _DWpRdsEvents_Event
     {   
+        [DispId(1)]
+        public virtual extern string LocalIP { get; set; }
+        [DispId(2)]
+        public virtual extern int ListenPort { get; set; }
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispId(-552)]
         public virtual extern void AboutBox();

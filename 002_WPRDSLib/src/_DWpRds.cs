@@ -18,6 +18,10 @@ namespace WPRDSLib
     ]
     public interface _DWpRds
     {
+        [DispId(1)]
+        string LocalIP { get; set; }
+        [DispId(2)]
+        int ListenPort { get; set; }
         /// <summary>
         /// DispId 3 maps to the server's start method, and the int result is passed back unchanged.
         /// </summary>

@@ -13,6 +13,18 @@ namespace WPRDCLib {
     [GuidAttribute("C3D04494-FB2B-4AB1-A995-2D2107920B67")]
     public interface _DWpRdc {
         
+        [DispIdAttribute(1)]
+        string Host { get; set; }
+        
+        [DispIdAttribute(2)]
+        int Port { get; set; }
+        
+        [DispIdAttribute(3)]
+        bool IsRepeater { get; set; }
+        
+        [DispIdAttribute(4)]
+        int RepeaterId { get; set; }
+        
         [MethodImplAttribute(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         [DispIdAttribute(5)]
         int Connect();
