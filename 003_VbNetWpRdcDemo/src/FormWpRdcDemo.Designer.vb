@@ -149,7 +149,7 @@ Partial Class FormWpRdcDemo
         Me.AxWpRdc1.Enabled = True
         Me.AxWpRdc1.Location = New System.Drawing.Point(2, 38)
         Me.AxWpRdc1.Name = "AxWpRdc1"
-        Me.AxWpRdc1.OcxState = CType(resources.GetObject("AxWpRdc1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.AxWpRdc1.OcxState = CType(resources.GetObject("AxWpRdc1.OcxState"), AxWPRDCLib.AxWpRdc.State)
         Me.AxWpRdc1.Size = New System.Drawing.Size(767, 399)
         Me.AxWpRdc1.TabIndex = 25
         '

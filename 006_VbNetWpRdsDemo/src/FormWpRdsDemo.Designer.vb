@@ -181,7 +181,7 @@ Partial Class FormWpRdsDemo
         Me.AxWpRds1.Enabled = True
         Me.AxWpRds1.Location = New System.Drawing.Point(173, 180)
         Me.AxWpRds1.Name = "AxWpRds1"
-        Me.AxWpRds1.OcxState = CType(resources.GetObject("AxWpRds1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.AxWpRds1.OcxState = CType(resources.GetObject("AxWpRds1.OcxState"), AxWPRDSLib.AxWpRds.State)
         Me.AxWpRds1.Size = New System.Drawing.Size(192, 82)
         Me.AxWpRds1.TabIndex = 6
         Me.AxWpRds1.Visible = False

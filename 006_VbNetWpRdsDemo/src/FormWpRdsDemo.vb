@@ -19,6 +19,10 @@ Public Partial Class FormWpRdsDemo
         AxWpRds1.Stop()
     End Sub
 
+    Private Sub btnRepeaterConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRepeaterConn.Click
+        AxWpRds1.ConnectRepeater(textBoxRepeaterIp.Text, Convert.ToInt32(textBoxRepeaterPort.Text), Convert.ToInt32(textBoxRepeaterId.Text))
+    End Sub
+
     ''' <summary>
     ''' Event handlers log only the event name; their event arguments are not read.
     ''' </summary>
