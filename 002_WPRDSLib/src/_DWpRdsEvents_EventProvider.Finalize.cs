@@ -6,11 +6,16 @@ namespace WPRDSLib
 
     internal sealed partial class _DWpRdsEvents_EventProvider
     {
+        ~_DWpRdsEvents_EventProvider()
+        {
+            this.Cleanup();
+        }
+
         /// <summary>
-        /// The cleanup that Dispose runs: unadvises every sink helper still listed and releases the
-        /// connection point. Any exception is swallowed, as cleanup at finalization must.
+        /// The cleanup that the finalizer and Dispose run: unadvises every sink helper still listed
+        /// and releases the connection point. Any exception is swallowed, as cleanup at finalization must.
         /// </summary>
-        private void Finalize()
+        private void Cleanup()
         {
             Monitor.Enter(this);
 

@@ -5,11 +5,15 @@ namespace WPRDCLib {
     
     internal sealed partial class _DWpRdcEvents_EventProvider {
         
+        ~_DWpRdcEvents_EventProvider() {
+            Cleanup();
+        }
+        
         /// <summary>
-        /// The cleanup that Dispose runs: unadvises every sink still listed and releases the
-        /// connection point. Any exception is swallowed, as cleanup at finalization must.
+        /// The cleanup that the finalizer and Dispose run: unadvises every sink still listed and
+        /// releases the connection point. Any exception is swallowed, as cleanup at finalization must.
         /// </summary>
-        private void Finalize() {
+        private void Cleanup() {
             System.Threading.Monitor.Enter(this);
             try {
                 if ((m_ConnectionPoint != null)) {

@@ -339,10 +339,10 @@ namespace WPRDCLib {
         }
         
         /// <summary>
-        /// Runs the cleanup from Finalize, then stops the finalizer from running it a second time.
+        /// Runs the finalizer's cleanup, then stops the finalizer from running it a second time.
         /// </summary>
         public void Dispose() {
-            Finalize();
+            Cleanup();
             GC.SuppressFinalize(this);
         }
     }

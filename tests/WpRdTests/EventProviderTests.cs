@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Threading;
 using Xunit;
 
 namespace WpRdTests
@@ -57,7 +58,7 @@ namespace WpRdTests
         }
 
         [Fact]
-        public void DisposeUnadvisesEveryHandlerLeft()
+        public void DisposeOrCollectionUnadvisesEveryHandlerLeft()
         {
             var server = new FakeConnectionPoint();
             var serverEvents = server.CreateProvider<WPRDSLib._DWpRdsEvents_Event>(typeof(WPRDSLib.WpRds), "WPRDSLib._DWpRdsEvents_EventProvider");
@@ -70,6 +71,21 @@ namespace WpRdTests
 
             ((IDisposable)serverEvents).Dispose();
             ((IDisposable)viewerEvents).Dispose();
+
+            Assert.Empty(server.Sinks);
+            Assert.Empty(viewer.Sinks);
+
+            // Providers that nobody disposes, made on a thread whose stack is then gone.
+            var thread = new Thread(() =>
+            {
+                server.CreateProvider<WPRDSLib._DWpRdsEvents_Event>(typeof(WPRDSLib.WpRds), "WPRDSLib._DWpRdsEvents_EventProvider").OnStart += () => { };
+                viewer.CreateProvider<WPRDCLib._DWpRdcEvents_Event>(typeof(WPRDCLib.WpRdc), "WPRDCLib._DWpRdcEvents_EventProvider").add_OnConnecting(() => { });
+            });
+            thread.Start();
+            thread.Join();
+            Assert.Single(server.Sinks);
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
 
             Assert.Empty(server.Sinks);
             Assert.Empty(viewer.Sinks);
