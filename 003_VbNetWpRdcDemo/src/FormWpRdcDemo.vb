@@ -6,15 +6,17 @@ Public Class FormWpRdcDemo
     Private Sub buttonConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonConn.Click
         ' Only the host is trimmed; the password is passed exactly as typed, spaces included.
         AxWpRdc1.Host = textBoxHost.Text.Trim()
-        ' Convert.ToInt32 throws FormatException on empty or non-numeric text and
-        ' OverflowException past the Int32 range; nothing here catches it, so Connect() is never
-        ' reached.
-        AxWpRdc1.Port = Convert.ToInt32(textBoxPort.Text)
+        ' The port, and the ID in relay mode, must be whole numbers in the Int32 range; otherwise
+        ' this is logged and Connect() is not reached. The ID is not read when relay mode is off.
+        Dim port, repeaterId As Integer
+        If Not Integer.TryParse(textBoxPort.Text, port) OrElse (checkBoxIsRepeater.Checked AndAlso Not Integer.TryParse(textBoxRepeaterId.Text, repeaterId)) Then
+            AddLog("Port and ID must be whole numbers")
+            Return
+        End If
+        AxWpRdc1.Port = port
         AxWpRdc1.SetPassword(textBoxPassword.Text)
         AxWpRdc1.IsRepeater = checkBoxIsRepeater.Checked
-        ' Parsed even when relay mode is off, so this box must hold a whole number before any
-        ' connect.
-        AxWpRdc1.RepeaterId = Convert.ToInt32(textBoxRepeaterId.Text)
+        If checkBoxIsRepeater.Checked Then AxWpRdc1.RepeaterId = repeaterId
         AxWpRdc1.Connect()
     End Sub
 

@@ -20,7 +20,12 @@ Public Partial Class FormWpRdsDemo
     End Sub
 
     Private Sub btnRepeaterConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRepeaterConn.Click
-        AxWpRds1.ConnectRepeater(textBoxRepeaterIp.Text, Convert.ToInt32(textBoxRepeaterPort.Text), Convert.ToInt32(textBoxRepeaterId.Text))
+        Dim port, repeaterId As Integer
+        If Not Integer.TryParse(textBoxRepeaterPort.Text, port) OrElse Not Integer.TryParse(textBoxRepeaterId.Text, repeaterId) Then
+            AddLog("Port and ID must be whole numbers")
+            Return
+        End If
+        AxWpRds1.ConnectRepeater(textBoxRepeaterIp.Text, port, repeaterId)
     End Sub
 
     ''' <summary>

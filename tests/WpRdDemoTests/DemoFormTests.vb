@@ -58,6 +58,7 @@ Public Class DemoFormTests
 
         Find(Of TextBox)(viewer, "textBoxHost").Text = "127.0.0.1"
         Find(Of TextBox)(viewer, "textBoxPort").Text = "6688"
+        Find(Of TextBox)(viewer, "textBoxRepeaterId").Text = ""
         Press(viewer, "buttonConn")
         WaitForLog(viewer, "OnConnecting")
         WaitForLog(viewer, "OnConnected")
