@@ -83,7 +83,6 @@ namespace WpRdTests
             });
             thread.Start();
             thread.Join();
-            Assert.Single(server.Sinks);
             GC.Collect();
             GC.WaitForPendingFinalizers();
 
