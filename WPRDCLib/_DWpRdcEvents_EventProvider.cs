@@ -15,33 +15,15 @@ namespace WPRDCLib {
         private IConnectionPoint m_ConnectionPoint;
         
         /// <summary>
-        /// Connects lazily to the outgoing interface identified by these sixteen bytes; runs on the
+        /// Connects lazily to the outgoing interface, _DWpRdcEvents, by its GUID; runs on the
         /// first subscription and again after the last one is removed, because removal clears both
         /// fields.
         /// </summary>
         private void Init() {
-            IConnectionPoint tmpConnectionPoint = null;
-            Guid tmpIID = new System.Guid(new byte[] {
-                        175,
-                        81,
-                        12,
-                        14,
-                        182,
-                        155,
-                        24,
-                        72,
-                        166,
-                        199,
-                        234,
-                        37,
-                        33,
-                        166,
-                        224,
-                        159});
+            Guid eventsIid = typeof(_DWpRdcEvents).GUID;
             // FindConnectionPoint throws if the container does not expose this interface, so the
             // first add fails before any sink is advised.
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out tmpConnectionPoint);
-            m_ConnectionPoint = tmpConnectionPoint;
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out m_ConnectionPoint);
             // A fresh list is created on every Init, so it is null exactly when the connection
             // point is null.
             m_aEventSinkHelpers = new ArrayList();
@@ -60,11 +42,9 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
                 // Advise comes before the handler is stored and the sink is added to the list. If
                 // it throws, the list is left unchanged and no cookie needs undoing.
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnConnectedDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
@@ -117,9 +97,7 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnDisconnectedDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
@@ -161,9 +139,7 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnAuthCancelledDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
@@ -205,9 +181,7 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnAuthFailuredDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
@@ -249,9 +223,7 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnErrorDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }
@@ -293,9 +265,7 @@ namespace WPRDCLib {
                     Init();
                 }
                 _DWpRdcEvents_SinkHelper _SinkHelper = new _DWpRdcEvents_SinkHelper();
-                int cookie = 0;
-                m_ConnectionPoint.Advise(_SinkHelper, out cookie);
-                _SinkHelper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(_SinkHelper, out _SinkHelper.m_dwCookie);
                 _SinkHelper.m_OnConnectingDelegate = handler;
                 m_aEventSinkHelpers.Add(_SinkHelper);
             }

@@ -31,18 +31,11 @@ namespace WPRDSLib
         /// </summary>
         private void Init()
         {
-            IConnectionPoint ppCP = null;
+            Guid eventsIid = typeof(_DWpRdsEvents).GUID;
 
-            // These sixteen bytes build the same GUID as the event interface attribute in
-            // _DWpRdsEvents.cs (85F61DFD-...), in the byte order the Guid byte-array constructor
-            // expects. The two must stay in step.
-            byte[] bGUID = new byte[] { 253, 0x1d, 0xf6, 0x85, 0x9d, 0x97, 0xb7, 0x47, 0xaa, 0xec, 0xbb, 80, 0x87, 0xc5, 90, 0x5f };
-            Guid gUID = new Guid(bGUID);
-
-            // If the container does not expose this interface, ppCP stays null and the Advise that
-            // follows fails.
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref gUID, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            // If the container does not expose this interface, the connection point stays null and
+            // the Advise that follows fails.
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out this.m_ConnectionPoint);
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -67,13 +60,10 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
                     // Advise comes before the delegate is set. An event raised in between reaches
-                    // a helper whose slot is still null and is ignored.
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    // Without the cookie saved here, remove could not detach this sink from the
-                    // server.
-                    helper.m_dwCookie = num;
+                    // a helper whose slot is still null and is ignored. Without the cookie saved
+                    // here, remove could not detach this sink from the server.
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnErrorDelegate = value;
                     // The helper is only listed once Advise has succeeded. If Advise throws,
                     // nothing is stored.
@@ -149,9 +139,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnStopDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
@@ -210,9 +198,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnClientConnectDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
@@ -271,9 +257,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnClientDisconnectDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
@@ -332,9 +316,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnStartDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
@@ -393,9 +375,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnListenDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
@@ -454,9 +434,7 @@ namespace WPRDSLib
                     }
 
                     _DWpRdsEvents_SinkHelper helper = new _DWpRdsEvents_SinkHelper();
-                    int num = 0;
-                    this.m_ConnectionPoint.Advise(helper, out num);
-                    helper.m_dwCookie = num;
+                    this.m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                     helper.m_OnConnectRepeaterDelegate = value;
                     this.m_aEventSinkHelpers.Add(helper);
                 }
