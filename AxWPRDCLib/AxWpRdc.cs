@@ -122,8 +122,7 @@ namespace AxWPRDCLib {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Connect", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int retVal = this.ocx.Connect();
-            return retVal;
+            return this.ocx.Connect();
         }
         
         public virtual void Disconnect() {

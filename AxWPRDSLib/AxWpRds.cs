@@ -216,8 +216,7 @@ namespace AxWPRDSLib
             {
                 throw new AxHost.InvalidActiveXStateException("Start", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int _retval = this.ocx.Start();
-            return _retval;
+            return this.ocx.Start();
         }
         
         public virtual void Stop()
